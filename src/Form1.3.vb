@@ -13,7 +13,6 @@ Partial Public Class Form1
 
 
 
-    Public Const myformats_ForeColor As Int32 = 10
 
 
 

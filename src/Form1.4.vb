@@ -268,7 +268,7 @@ Partial Public Class Form1
                 Microsoft.Win32.Registry.SetValue(TULF_REGHIVE, "OpenFile", My.Computer.FileSystem.GetName(OpenFileDialog1.FileName))
 
                 Me.Cursor = Cursors.WaitCursor
-                Call openFile(OpenFile)
+                Call Me.openFile(OpenFile)
                 Me.Cursor = Cursors.Default
             End If
         Catch ex As Exception

@@ -1,0 +1,3 @@
+Public Class Html_view
+
+End Class
