@@ -159,9 +159,8 @@ Partial Public Class Form1
                     m = myhist(i)
                 End If
             Next
-            ' IPBox is only refilled when more than two entries remain. Otherwise it keeps its
-            ' previous items.
-            If ar.Length > 2 Then
+            ' IPBox is refilled whenever at least one entry was kept.
+            If j > 0 Then
                 IPBox.Items.Clear()
                 IPBox.Items.AddRange(ar)
                 IPBox.Text = histfile.Get_Line(1)

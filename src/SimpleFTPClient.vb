@@ -40,8 +40,8 @@ Public Class SimpleFTPClient
     End Function
 
     Private Function Answer(ByVal ex As WebException) As String
-        Dim response As FtpWebResponse = TryCast(ex.Response, FtpWebResponse)
-        If response Is Nothing Then Return ex.Status.ToString & ": " & ex.Message
-        Return CInt(response.StatusCode).ToString & ": " & response.StatusDescription
+        ' Only a protocol error carries the server's answer, its code and message.
+        If ex.Status <> WebExceptionStatus.ProtocolError Then Return ex.Status.ToString & ": " & ex.Message
+        Return CType(ex.Response, FtpWebResponse).StatusDescription.Trim
     End Function
 End Class

@@ -13,11 +13,14 @@ Public Module UI
     Private ReadOnly Work As New BlockingCollection(Of Action)
     Private Worker As Thread
     Private Ticker As Windows.Forms.Timer
+    Private Main As DormeVex.Form1
     Private ReadOnly Answered As New List(Of Form)
     ''' <summary>What the tests answer next, in order: each gets the modal form that is shown.</summary>
     Public ReadOnly Answers As New Queue(Of Action(Of Form))
     ''' <summary>The title and text of each dialog answered, in order.</summary>
     Public ReadOnly Seen As New List(Of String)
+
+    Private Const Unexpected As String = "unexpected: "
 
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
 
@@ -44,6 +47,7 @@ Public Module UI
                          Answers.Clear()
                          Seen.Clear()
                          body()
+                         Assert.DoesNotContain(Seen, Function(t) t.StartsWith(Unexpected))
                      Catch ex As Exception
                          failure = ex
                      Finally
@@ -55,14 +59,21 @@ Public Module UI
     End Sub
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
-        Answered.RemoveAll(Function(f) Not f.Visible)
         Dim open As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If open Is Nothing OrElse Answered.Contains(open) OrElse Answers.Count = 0 Then Exit Sub
+        If open Is Nothing OrElse Answered.Contains(open) Then Exit Sub
+        ' A dialog is answered once each time it is shown.
         Answered.Add(open)
+        AddHandler open.VisibleChanged, Sub(f, a) Answered.Remove(CType(f, Form))
         Dim text As FieldInfo = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim mb As DormeVex.MB_msg_box = TryCast(open, DormeVex.MB_msg_box)
         Seen.Add(open.Text & "|" & If(text IsNot Nothing, text.GetValue(open), If(mb IsNot Nothing, mb.MSG.Text, "")))
-        Answers.Dequeue()(open)
+        Try
+            Answers.Dequeue()(open)
+        Catch ex As Exception
+            ' A dialog that no answer fits is closed, so that the test fails instead of hanging.
+            Seen.Add(Unexpected & Seen.Last)
+            open.Close()
+        End Try
     End Sub
 
     ''' <summary>Clicks the dialog's button of that text.</summary>
@@ -117,13 +128,14 @@ Public Module UI
         GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(app, New ReadOnlyCollection(Of String)(args))
         Dim framework As Type = GetType(ApplicationServices.WindowsFormsApplicationBase)
         framework.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
-        Dim main As DormeVex.Form1 = CType(framework.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), DormeVex.Form1)
-        main.Show()
+        Main = CType(framework.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app), DormeVex.Form1)
+        Main.Show()
         Application.DoEvents()
-        Return main
+        Return Main
     End Function
 
     Private Sub Close()
+        If Main IsNot Nothing Then Main.Close()
         MyProject.Forms.Form1 = Nothing
         MyProject.Forms.Dialog1 = Nothing
         MyProject.Forms.MB_msg_box = Nothing
