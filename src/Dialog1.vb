@@ -138,7 +138,7 @@ Public Class Dialog1
         ' Special rows are found by substring in noformat, so any part of "FirstRow", such as
         ' "Row", also counts. They keep one line under the bare name; columns use name_1 to
         ' name_4.
-        If InStr(noformat, mylastFormatname, CompareMethod.Text) > 0 Then
+        If InStr(noformat, fname, CompareMethod.Text) > 0 Then
             mystring = fname & "|"
             mystring &= tb_1.Text.ToString.Trim & "|"
             mystring &= "|"
@@ -320,8 +320,8 @@ Public Class Dialog1
             Build_font(tb_2, FormatNamen.SelectedItem & "_2")
             Build_font(tb_3, FormatNamen.SelectedItem & "_3")
             Build_font(tb_4, FormatNamen.SelectedItem & "_4")
-            ' Only column names are remembered here, and Safefrm uses this value, not the combo
-            ' text, to pick the save layout.
+            ' Only column names are remembered here, to be selected again when the list is
+            ' refilled.
             mylastFormatname = FormatNamen.SelectedItem
         End If
         mysave = True
@@ -497,7 +497,6 @@ Public Class Dialog1
         If FontDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             tb_4.Font = FontDialog1.Font
             tb_4.ForeColor = FontDialog1.Color
-            tb_4.Text = FormatNamen.Text
             Safefrm()
         End If
     End Sub

@@ -438,10 +438,10 @@ Partial Public Class Form1
 
             Dialog1.ff1.Set_Disable_Date(True)
             Dialog1.ff1.WriteLog("# Formatfile ", 1)
-            Dialog1.ff1.WriteLog("FirstRow|||-1|Microsoft Sans Serif|8,25|False|False|False|False|-16777216|", 1)
-            Dialog1.ff1.WriteLog("SecondRow|||-1907998|Microsoft Sans Serif|8,25|False|False|False|False|-16777216|", 1)
-            Dialog1.ff1.WriteLog("----------------|||-16777216|Microsoft Sans Serif|8,25|False|False|False|False|-16777216|", 1)
-            Dialog1.ff1.WriteLog("FilterRow|||-77|Microsoft Sans Serif|8,25|False|False|False|False|-16777216|", 1)
+            Dialog1.ff1.WriteLog("FirstRow|||-1|Microsoft Sans Serif|8|False|False|False|False|-16777216|", 1)
+            Dialog1.ff1.WriteLog("SecondRow|||-1907998|Microsoft Sans Serif|8|False|False|False|False|-16777216|", 1)
+            Dialog1.ff1.WriteLog("----------------|||-16777216|Microsoft Sans Serif|8|False|False|False|False|-16777216|", 1)
+            Dialog1.ff1.WriteLog("FilterRow|||-77|Microsoft Sans Serif|8|False|False|False|False|-16777216|", 1)
         End If
 
         Dim f() As String

@@ -66,14 +66,29 @@ Public Module UI
         AddHandler open.VisibleChanged, Sub(f, a) Answered.Remove(CType(f, Form))
         Dim text As FieldInfo = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim mb As DormeVex.MB_msg_box = TryCast(open, DormeVex.MB_msg_box)
-        Seen.Add(open.Text & "|" & If(text IsNot Nothing, text.GetValue(open), If(mb IsNot Nothing, mb.MSG.Text, "")))
-        Try
-            Answers.Dequeue()(open)
-        Catch ex As Exception
-            ' A dialog that no answer fits is closed, so that the test fails instead of hanging.
-            Seen.Add(Unexpected & Seen.Last)
-            open.Close()
-        End Try
+        Dim said As String = open.Text & "|" & If(text IsNot Nothing, text.GetValue(open), If(mb IsNot Nothing, mb.MSG.Text, ""))
+        Seen.Add(said)
+        ' The answer runs from the dialog's own message loop, so that it may open further dialogs.
+        Dim reply As Action(Of Form) = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+        open.BeginInvoke(Sub()
+                             Try
+                                 reply(open)
+                             Catch ex As Exception
+                                 ' A dialog that no answer fits is closed, so that the test fails instead of hanging.
+                                 Seen.Add(Unexpected & said & " " & ex.Message)
+                                 open.Close()
+                             End Try
+                         End Sub)
+    End Sub
+
+    ''' <summary>Lets the forms work until the condition holds, five seconds at most.</summary>
+    Public Sub Until(ByVal condition As Func(Of Boolean))
+        Dim t As Date = Date.Now.AddSeconds(5)
+        Do Until condition()
+            If Date.Now > t Then Throw New TimeoutException("waited in vain")
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
     End Sub
 
     ''' <summary>Clicks the dialog's button of that text.</summary>
