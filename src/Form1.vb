@@ -527,7 +527,7 @@ Partial Public Class Form1
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(984, 662)
         Me.Controls.Add(Me.PictureBox2)
         Me.Controls.Add(Me.dataGridView_preView)
