@@ -53,6 +53,7 @@ Partial Class AboutBox1
         Me.LabelCompanyName.Name = "LabelCompanyName"
         Me.LabelCompanyName.Size = New System.Drawing.Size(0, 13)
         Me.LabelCompanyName.TabIndex = 2
+        Me.LabelCompanyName.UseMnemonic = False
         '
         'LabelCopyright
         '
@@ -61,6 +62,7 @@ Partial Class AboutBox1
         Me.LabelCopyright.Name = "LabelCopyright"
         Me.LabelCopyright.Size = New System.Drawing.Size(0, 13)
         Me.LabelCopyright.TabIndex = 3
+        Me.LabelCopyright.UseMnemonic = False
         '
         'OK_Button
         '

@@ -332,8 +332,11 @@ Partial Public Class Form1
     Private Sub txtFileToImport_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFileToImport.TextChanged
 
         Me.fileCSV = Me.txtFileToImport.Text
-        Me.dirCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).DirectoryName
-        Me.fileNevCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).Name
+        Try
+            Me.dirCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).DirectoryName
+            Me.fileNevCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).Name
+        Catch ex As Exception
+        End Try
 
     End Sub
 

@@ -78,6 +78,20 @@ Public Class LocalLogTest
     End Sub
 
     <Fact>
+    Public Sub TypedPathIsPreviewed()
+        UI.Run(Sub()
+                   Dim f = UI.Start()
+                   Dim p = Write("typed.csv", Sample)
+                   Dim box = UI.Ctl(Of TextBox)(f, "txtFileToImport")
+                   box.Text = ""
+                   box.Text = Logs & Path.DirectorySeparatorChar
+                   Preview(f, p)
+                   Assert.Equal("typed.csv: 2 Rows", f.ToolStripStatusLabel1.Text)
+                   Assert.Equal("two", Grid(f).Item(1, 1).Value)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MissingFileIsReportedWithoutACrash()
         UI.Run(Sub()
                    Dim f = UI.Start()
