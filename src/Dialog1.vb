@@ -30,10 +30,15 @@ Public Class Dialog1
         If My.Computer.FileSystem.FileExists((FormatFileNAmebak)) Then
             My.Computer.FileSystem.CopyFile(FormatFileNAmebak, FormatFileNAme, True)
         End If
+        ' Saving is off while the boxes are emptied, so their TextChanged does not write into the
+        ' file just put back.
+        Dim saving As Boolean = mysave
+        mysave = False
         Build_font(tb_1, "FirstRow")
         Build_font(tb_2, "FirstRow")
         Build_font(tb_3, "FirstRow")
         Build_font(tb_4, "FirstRow")
+        mysave = saving
         DialogResult = Windows.Forms.DialogResult.Cancel
         mylastFormatname = ""
         Me.Close()
@@ -158,6 +163,7 @@ Public Class Dialog1
             Else
                 ff1.WriteLog(mystring, 1)
             End If
+            mysave = True
             Exit Sub
         End If
 
@@ -371,7 +377,7 @@ Public Class Dialog1
     Public Function get_type(ByVal eintrag As String) As String
         Try
             Dim i As Integer
-            For i = 0 To UBound(Form1.myHeaders) - 1
+            For i = 0 To UBound(Form1.myHeaders)
                 If (Form1.myHeaders(i) = eintrag) Then Return Form1.mytypes(i)
             Next
         Catch ex As Exception
@@ -408,6 +414,7 @@ Public Class Dialog1
 
                     My.Computer.FileSystem.CopyFile(FormatFileDEF, FormatFileNAme)
                 Else
+                    My.Computer.FileSystem.DeleteFile(FormatFileNAme)
                     ff1.Set_Disable_Date(True)
                     ff1.WriteLog("# Formatfile ", 1)
                     ' -1 and -16777216 are &HFFFFFFFF and &HFF000000, the same white back and

@@ -44,7 +44,7 @@ Partial Public Class Form1
 
         Dim browseFileDialog As New OpenFileDialog() ' Define neues FileDialog
 
-        browseFileDialog.InitialDirectory = Application.ExecutablePath.ToString() ' Setzt das init Dir. des FileDialogs
+        browseFileDialog.InitialDirectory = Application.StartupPath ' Setzt das init Dir. des FileDialogs
 
         browseFileDialog.Filter = FileFilterSTring 'Setzt den Filter
 
@@ -103,9 +103,11 @@ Partial Public Class Form1
             Dim dsPreview As DataSet = Me.LoadCSV(-1, Filterstr)
 
 
-            dsPreview.Tables(0).Select(Filterstr)
+            If dsPreview.Tables.Count > 0 Then
+                dsPreview.Tables(0).Select(Filterstr)
 
-            StatusStrip1.Items(0).Text = fileNevCSV & ": " & dsPreview.Tables(0).Rows.Count.ToString & " Rows"
+                StatusStrip1.Items(0).Text = fileNevCSV & ": " & dsPreview.Tables(0).Rows.Count.ToString & " Rows"
+            End If
 
             StatusStrip1.Show()
 
@@ -178,7 +180,7 @@ Partial Public Class Form1
 #Region "Menu's"
 
     ''' <summary>
-    ''' Finds the section named [fileNevCSV] in Schema.ini and sets the separator and character set
+    ''' Finds the section named [fileNevCSV] in schema.ini in dirCSV and sets the separator and character set
     ''' options from its keys.
     ''' </summary>
     Overloads Sub setINIWerte()
@@ -190,6 +192,7 @@ Partial Public Class Form1
         Dim myString() As String
         Dim myFormatString1 As String = ";"
         Dim myini As New TM_Logfile("Schema.ini")
+        myini.Set_Log_file_name(Me.dirCSV + "\schema.ini")
         Try
             readcontent = False
             start_section = False
@@ -235,8 +238,10 @@ Partial Public Class Form1
                                         Exit Select
                                     End If
                                     ' Offset 10 is the character after "Delimited(", so
-                                    ' "Delimited(;)" yields ";". A value shorter than 11
-                                    ' characters throws here.
+                                    ' "Delimited(;)" yields ";", and CSVDelimited stands for
+                                    ' "Delimited(,)". A value shorter than 11 characters throws
+                                    ' here.
+                                    If cont.ToUpper = "CSVDELIMITED" Then cont = "Delimited(,)"
                                     myFormatString1 = cont.Substring(myformats_ForeColor, 1)
                                     strFormat = cont
                                     Select Case myFormatString1
@@ -300,18 +305,18 @@ Partial Public Class Form1
         csvTable = New DataTable()
         cntrow = 0
         Dim Trennzeichen As String
+        Dim input As StreamReader = Nothing
         Try
             Dim trennZ As Char
 
-            ' An empty "other" separator falls back to ";". It is trimmed first, so a space or tab
-            ' typed there also becomes ";".
+            ' An empty "other" separator falls back to ";".
             If rdbSemicolon.Checked = True Then
                 Trennzeichen = ";"
             ElseIf rdbTab.Checked = True Then
                 trennZ = vbTab
                 Trennzeichen = trennZ.ToString
             ElseIf rdbSeparatorOther.Checked = True Then
-                Trennzeichen = txtSeparatorOtherChar.Text.Trim
+                Trennzeichen = txtSeparatorOtherChar.Text
             Else
                 Trennzeichen = ";"
             End If
@@ -322,20 +327,20 @@ Partial Public Class Form1
             If My.Computer.FileSystem.FileExists(fileCSV) Then ' Logfile kann geöffnet werden
                 Dim filefind As Boolean = True
                 Dim fileEncoding As System.Text.Encoding
-                ' ANSI maps to code page 1252, Unicode to UTF-16LE and OEM to ASCII. UTF-8 is used
-                ' when none is checked.
+                ' ANSI maps to code page 1252, Unicode to UTF-16LE and OEM to code page 850. UTF-8 is
+                ' used when none is checked.
                 If rdbAnsi.Checked = True Then
                     fileEncoding = enc_ISO
                 ElseIf rdbUnicode.Checked = True Then
                     fileEncoding = enc_UNI
                 ElseIf rdbOEM.Checked = True Then
-                    fileEncoding = enc_ASC
+                    fileEncoding = System.Text.Encoding.GetEncoding(850)
                 Else
                     fileEncoding = enc_UTF8
                 End If
                 ' This constructor also detects a byte order mark, and a BOM overrides the
                 ' encoding chosen above.
-                Dim input As New StreamReader(fileCSV, fileEncoding)
+                input = New StreamReader(fileCSV, fileEncoding)
                 Dim readLine As String = input.ReadLine()
                 row = Split(readLine, Trennzeichen)
                 For t1 As Integer = 0 To UBound(row)
@@ -428,6 +433,7 @@ Partial Public Class Form1
             DruckenToolStripButton.Enabled = True
             PictureBox2.Visible = False
         Catch ex As Exception
+            If input IsNot Nothing Then input.Close()
             MessageBox.Show(ex.Message, "Error - LoadCSV " & cntrow.ToString, MessageBoxButtons.OK, MessageBoxIcon.Error)
             lf.WriteLog("Error - LoadCSV" & ex.Message, 1)
 
@@ -442,6 +448,7 @@ Partial Public Class Form1
     ''' </summary>
     Function LoadCSVALT(ByVal numberOfRows As Integer, ByVal wstr As String) As DataSet
         Dim ds As DataSet = New DataSet()
+        Dim oledbConn As System.Data.Odbc.OdbcConnection = Nothing
 
         Try
 
@@ -452,7 +459,7 @@ Partial Public Class Form1
                 Dim MyconString As String = "Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=" & Me.dirCSV.Trim & ";Extensions=asc,csv,tab,txt;Persist Security Info=False"
 
 
-                Dim oledbConn As New System.Data.Odbc.OdbcConnection(MyconString.Trim)
+                oledbConn = New System.Data.Odbc.OdbcConnection(MyconString.Trim)
                 oledbConn.Open()
 
                 ' wstr is appended as SQL text, so it must be empty or a full clause that starts
@@ -497,6 +504,7 @@ Partial Public Class Form1
 
 
         Catch ex As Exception
+            If oledbConn IsNot Nothing Then oledbConn.Close()
             MessageBox.Show(ex.Message, "Error - LoadCSV", MessageBoxButtons.OK, MessageBoxIcon.Error)
             lf.WriteLog("Error - LoadCSV" & ex.Message, 1)
 

@@ -229,9 +229,7 @@ Partial Public Class Form1
                 Me.strFormat = "TabDelimited"
 
             ElseIf rdbSeparatorOther.Checked Then
-                ' Trim runs before the character is wrapped. A space typed as the separator
-                ' therefore ends up as "Delimited()".
-                Me.strFormat = "Delimited(" & txtSeparatorOtherChar.Text.Trim & ")"
+                Me.strFormat = "Delimited(" & txtSeparatorOtherChar.Text & ")"
 
 
             Else
@@ -377,17 +375,20 @@ Partial Public Class Form1
         For i = 0 To My.Application.CommandLineArgs.Count - 1
             Me.MyArgs(0, i) = My.Application.CommandLineArgs(i)
             ' Every argument needs a ":" and a name of at least two characters. Otherwise
-            ' Substring throws, and this loop is outside any Try.
-            Me.MyArgs(1, i) = MyArgs(0, i).Substring(0, MyArgs(0, i).IndexOf(":"))
-            Me.MyArgs(2, i) = MyArgs(0, i).Substring(MyArgs(0, i).IndexOf(":") + 1)
-            ' Only the first two letters of the name are compared, after upper-casing. "user:abc"
-            ' and "US:abc" both set myUser to "abc".
-            Select Case Me.MyArgs(1, i).ToUpper.Substring(0, 2)
-                Case "US"            ' User
-                    Me.myUser = Me.MyArgs(2, i)
-                Case "PW"            ' Passwort
-                    Me.mypw = Me.MyArgs(2, i)
-            End Select
+            ' Substring throws, and the argument is skipped.
+            Try
+                Me.MyArgs(1, i) = MyArgs(0, i).Substring(0, MyArgs(0, i).IndexOf(":"))
+                Me.MyArgs(2, i) = MyArgs(0, i).Substring(MyArgs(0, i).IndexOf(":") + 1)
+                ' Only the first two letters of the name are compared, after upper-casing. "user:abc"
+                ' and "US:abc" both set myUser to "abc".
+                Select Case Me.MyArgs(1, i).ToUpper.Substring(0, 2)
+                    Case "US"            ' User
+                        Me.myUser = Me.MyArgs(2, i)
+                    Case "PW"            ' Passwort
+                        Me.mypw = Me.MyArgs(2, i)
+                End Select
+            Catch ex As Exception
+            End Try
         Next i
         ''------------------------------------------------------------------------------------------------------------
         ''     Die Einstellungen vom LogFileReader
@@ -529,10 +530,8 @@ Partial Public Class Form1
                 If Not (Me.dataGridView_Filter.Item(i, 0).Value Is Nothing) Then
                     If Me.dataGridView_Filter.Item(i, 0).Value.ToString.Length > 0 Then
                         fstr = " AND ([" & Me.dataGridView_Filter.Columns(i).HeaderCell.Value.ToString & "] "
-                        ' Checks the raw cell text before "*" is replaced. Only a literal "%" at
-                        ' index 2 or later counts. For example, "ab%c" gives True, while "%ab" and
-                        ' "a%b" give False.
-                        iscontains = (Me.dataGridView_Filter.Item(i, 0).Value.ToString.IndexOf("%") > 1)
+                        ' Checks the raw cell text for a "%" or a "*", which becomes "%" below.
+                        iscontains = (Me.dataGridView_Filter.Item(i, 0).Value.ToString.IndexOfAny({"%"c, "*"c}) > -1)
                         ' A leading ">" or "<" makes a comparison on the rest of the text.
                         ' Anything else becomes a LIKE match.
                         tmp = Me.dataGridView_Filter.Item(i, 0).Value.ToString.Substring(0, 1)
@@ -547,7 +546,7 @@ Partial Public Class Form1
                                 strArray(1) = " like '"
                                 ' Quotes are doubled, "*" becomes "%", "?" becomes "_", and the
                                 ' pattern is upper-cased. For example, "err*" gives [Col] like
-                                ' 'ERR%%'.
+                                ' 'ERR%'.
                                 strArray(2) = _
                                     Replace( _
                                         Replace( _
@@ -572,8 +571,8 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' When the pattern holds no "%" (per the check above), a trailing "%" is appended, making the
-    ''' filter a prefix match. For example, "warn" gives like 'WARN%'.
+    ''' When the pattern holds no "%" or "*" (per the check above), a trailing "%" is appended,
+    ''' making the filter a prefix match. For example, "warn" gives like 'WARN%'.
     ''' </summary>
     Public Function getlike(ByVal b As Boolean) As String
         If b = False Then

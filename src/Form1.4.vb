@@ -206,8 +206,6 @@ Partial Public Class Form1
             lf.WriteLog("Error - SaveFile  SaveToolStripMenuItem_Click" & ex.Message, 1)
             Me.Cursor = Cursors.Default
         End Try
-        ' This runs after a cancel or a failed copy as well.
-        issaved = True
     End Sub
 
 
@@ -216,6 +214,7 @@ Partial Public Class Form1
             Me.Cursor = Cursors.WaitCursor
             ' An existing target file is overwritten.
             My.Computer.FileSystem.CopyFile(fileCSV, SaveFile, True)
+            issaved = True
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Save File  Copy to ")
@@ -285,6 +284,7 @@ Partial Public Class Form1
         Dim myuristring As String
         Dim myuri As System.Uri
         Dim myheadline As String = "Do you want to delete the logfile?"
+        IPtext.Text = IPBox.Text
         Dim mytext As String = "Logfile in " + ir.Eintrag("Device", 1) + " (IP: " + IPtext.Text.Trim + ")"
         Select Case MsgBoxmb(mytext & vbCr & vbCr & myheadline, MsgBoxStyle.YesNo, Me.Text)
             Case MsgBoxResult.No
@@ -293,7 +293,6 @@ Partial Public Class Form1
         End Select
 
         Me.Cursor = Cursors.WaitCursor
-        IPtext.Text = IPBox.Text
 
         Try
             myuristring = "FTP://" + IPtext.Text.Trim + "/RAM0/" + ir.Eintrag("LOGFileName", 1).Trim
@@ -311,7 +310,7 @@ Partial Public Class Form1
 
             Dim res As String
             ' This string is only used in messages. The delete itself uses myuri.
-            myuristring = "FTP://" & IPtext.Text.Trim & "/" & txtFileToImport.Text.Trim
+            myuristring = "FTP://" & IPtext.Text.Trim & "/" & ir.Eintrag("LOGFileName", 1).Trim
             res = ftp.FTP_Del(myuri)
             ' As with Download, a result starting with "0:" means success.
             If res.Substring(0, 2) = "0:" Then
@@ -392,7 +391,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub dataGridView_preView_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles dataGridView_Filter.Scroll
+    Private Sub dataGridView_preView_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles dataGridView_preView.Scroll
         Try
             dataGridView_Filter.HorizontalScrollingOffset = dataGridView_preView.HorizontalScrollingOffset
         Catch ex As Exception

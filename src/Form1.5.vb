@@ -53,8 +53,11 @@ Partial Public Class Form1
                     Dim act_Rowvalue As String
                     Dim value_found As Boolean
                     ' Rule slots 1 to 4 are tested in order on every cell, so a later matching
-                    ' rule overwrites the colours and font set by an earlier one.
-                    If Not myformats(1, 1, c) Is Nothing Then
+                    ' rule overwrites the colours and font set by an earlier one. Only rules that
+                    ' getf found for this column count, and a rule with an empty pattern matches
+                    ' nothing.
+                    If myformats(0, 1, c) = "TRUE" Then
+                        found = False
                         If myformats(1, 1, c).Length > 0 Then
                             found = True
                             above = myformats(1, 1, c)
@@ -74,7 +77,8 @@ Partial Public Class Form1
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 1, c))
                         End If
                     End If
-                    If Not myformats(1, 2, c) Is Nothing Then
+                    If myformats(0, 2, c) = "TRUE" Then
+                        found = False
                         If myformats(1, 2, c).Length > 0 Then
                             found = True
                             above = myformats(1, 2, c)
@@ -91,7 +95,8 @@ Partial Public Class Form1
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 2, c))
                         End If
                     End If
-                    If Not myformats(1, 3, c) Is Nothing Then
+                    If myformats(0, 3, c) = "TRUE" Then
+                        found = False
                         If myformats(1, 3, c).Length > 0 Then
                             found = True
                             above = myformats(1, 3, c)
@@ -108,7 +113,8 @@ Partial Public Class Form1
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 3, c))
                         End If
                     End If
-                    If Not myformats(1, 4, c) Is Nothing Then
+                    If myformats(0, 4, c) = "TRUE" Then
+                        found = False
                         If myformats(1, 4, c).Length > 0 Then
                             found = True
                             above = myformats(1, 4, c)
@@ -293,7 +299,7 @@ Partial Public Class Form1
         sw.WriteLine(st)
         st = "<table>"
         sw.WriteLine(st)
-        st = "<form> <a href=""javascript:window.print()""> Print </a> </form"
+        st = "<form> <a href=""javascript:window.print()""> Print </a> </form>"
         sw.WriteLine(st)
         st = "<tbody>"
         sw.WriteLine(st)

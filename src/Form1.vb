@@ -685,8 +685,8 @@ Partial Public Class Form1
     ''' Declared Ansi to match ShellExecuteA, so strings passed here are converted to the system
     ''' code page.
     ''' </summary>
-    Private Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Long, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Long) As Long
-    Private Declare Ansi Function GetDesktopWindow Lib "user32" () As Long
+    Private Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As IntPtr, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As IntPtr
+    Private Declare Ansi Function GetDesktopWindow Lib "user32" () As IntPtr
 
     ''' <summary>
     ''' Field initializers, including the log, history and INI objects, have already run before this

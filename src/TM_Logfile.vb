@@ -65,7 +65,7 @@ Public Class TM_Logfile
 			System.IO.File.WriteAllLines(Logname, strings, enc_ISO)
 		End If
 
-		file = System.IO.File.AppendText(Logname)
+		file = New System.IO.StreamWriter(Logname, True, enc_ISO)
 		Using (file)
 			file.WriteLine(logdatum)
 			file.Close()
@@ -129,7 +129,7 @@ Public Class TM_Logfile
 		Dim arrLogData() As String
 
 		Try
-			arrLogData = System.IO.File.ReadAllLines(LOG_FILE_NAME)
+			arrLogData = System.IO.File.ReadAllLines(LOG_FILE_NAME, enc_ISO)
 
 			For i As Int32 = Line_Number To arrLogData.GetUpperBound(0)
 				arrLogData(i - 1) = arrLogData(i)
@@ -146,8 +146,9 @@ Public Class TM_Logfile
 
 	End Sub
 	Public Function Get_LOG_ARRAY() As String()
-		Dim strings() As String = System.IO.File.ReadAllLines(LOG_FILE_NAME, enc_ISO)
+		Dim strings() As String = {}
 		Try
+			strings = System.IO.File.ReadAllLines(LOG_FILE_NAME, enc_ISO)
 			Get_LOG_ARRAY = strings
 		Catch
 			Get_LOG_ARRAY = strings

@@ -25,6 +25,7 @@ Public Class cDirList
 		End With
 		' The filename is the key, so adding a second entry with the same name raises an error.
 		mCol.Add(myItem, sFilename)
+		Add = myItem
 	End Function
 	Public Function Clear()
 		If mCol.Count > 0 Then

@@ -75,7 +75,7 @@ Public Class DeviceTest
                    f.IPBox.Text = Address
                    UI.Answers.Enqueue(UI.Click("No"))
                    f.Delete_Logfile.PerformClick()
-                   Assert.Contains("Do you want to delete the logfile?", Assert.Single(UI.Seen))
+                   Assert.Contains("(IP: " & Address & ")" & vbCr & vbCr & "Do you want to delete the logfile?", Assert.Single(UI.Seen))
                    Assert.True(File.Exists(DeviceLog))
                    UI.Answers.Enqueue(UI.Click("Yes"))
                    f.ToolStripButtonDelete.PerformClick()

@@ -95,6 +95,12 @@ Public Class FormatTest
     Public Sub CancelAndClosingPutBackTheFile()
         UI.Run(Sub()
                    Dim f = Loaded()
+                   Columns(f, Sub(d)
+                                  d.FormatNamen.SelectedItem = "Level"
+                                  d.tb_2.Text = "WARN"
+                                  d.OK_Button.PerformClick()
+                              End Sub)
+                   ' Emptying the boxes on the way out does not touch the rule put back.
                    Dim before As String = File.ReadAllText(FormatFile)
                    Columns(f, Sub(d)
                                   d.FormatNamen.SelectedItem = "Level"
@@ -118,6 +124,7 @@ Public Class FormatTest
     Public Sub ResetWritesTheDefaultRows()
         UI.Run(Sub()
                    Dim f = Loaded()
+                   Dim seeded As String = File.ReadAllText(FormatFile)
                    Columns(f, Sub(d)
                                   d.FormatNamen.SelectedItem = "FirstRow"
                                   UI.Answers.Enqueue(Colour(Color.Red))
@@ -125,11 +132,56 @@ Public Class FormatTest
                                   Assert.StartsWith("FirstRow|||" & Color.Red.ToArgb & "|", d.GetFormat("FirstRow"))
                                   d.Reset.PerformClick()
                                   Assert.Equal("FirstRow|||-1|Microsoft Sans Serif|8|False|False|False|False|-16777216|", d.GetFormat("FirstRow"))
+                                  Assert.Equal(seeded, File.ReadAllText(FormatFile))
                                   File.WriteAllText(Path.Combine(UI.Folder, "DormeVex_Format.def"), "# Formatfile" & vbCrLf & "FirstRow|||-65536|Microsoft Sans Serif|9|False|False|False|False|-16777216|" & vbCrLf & "SecondRow|||-256|Microsoft Sans Serif|9|False|False|False|False|-16777216|" & vbCrLf)
                                   d.Reset.PerformClick()
                                   Assert.Equal(File.ReadAllText(Path.Combine(UI.Folder, "DormeVex_Format.def")), File.ReadAllText(FormatFile))
                                   d.OK_Button.PerformClick()
                               End Sub)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OnlyTheColumnsOwnRulesWithAPatternApply()
+        UI.Run(Sub()
+                   Dim f = Loaded()
+                   ' The format file may be edited by hand: rule 2 has no pattern and matches nothing.
+                   File.AppendAllText(FormatFile, "Level_1|ERR*||" & Color.Red.ToArgb & "|Microsoft Sans Serif|8|False|False|False|False|-16777216|" & vbCrLf &
+                                      "Level_2|||" & Color.Blue.ToArgb & "|Microsoft Sans Serif|8|False|False|False|False|-16777216|" & vbCrLf)
+                   UI.Ctl(Of Button)(f, "btnPreview").PerformClick()
+                   Dim grid = UI.Ctl(Of DataGridView)(f, "dataGridView_preView")
+                   Assert.Equal(Color.Red.ToArgb, grid.Item(0, 1).Style.BackColor.ToArgb)
+                   ' Another log has no rules for its first column.
+                   File.WriteAllText(Path.Combine(UI.Folder, "other.csv"), "Kind;Text" & vbCrLf & "INFO;a" & vbCrLf & "ERROR;b" & vbCrLf)
+                   UI.Ctl(Of TextBox)(f, "txtFileToImport").Text = Path.Combine(UI.Folder, "other.csv")
+                   UI.Ctl(Of Button)(f, "btnPreview").PerformClick()
+                   Assert.Equal(-1907998, grid.Item(0, 1).Style.BackColor.ToArgb)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RulesOfAColumnNamedWithUmlautsStay()
+        UI.Run(Sub()
+                   Dim f = UI.Start()
+                   File.WriteAllText(Path.Combine(UI.Folder, "logfile.csv"), "Größe;Text" & vbCrLf & "groß;a" & vbCrLf & "klein;b" & vbCrLf, System.Text.Encoding.GetEncoding(1252))
+                   UI.Ctl(Of Button)(f, "btnPreview").PerformClick()
+                   Columns(f, Sub(d)
+                                  d.FormatNamen.SelectedItem = "Größe"
+                                  d.tb_1.Text = "gro*"
+                                  UI.Answers.Enqueue(Colour(Color.Red))
+                                  d.Bt_Background_1.PerformClick()
+                                  d.OK_Button.PerformClick()
+                              End Sub)
+                   Dim grid = UI.Ctl(Of DataGridView)(f, "dataGridView_preView")
+                   Assert.Equal(Color.Red.ToArgb, grid.Item(0, 0).Style.BackColor.ToArgb)
+                   ' A rule of another column that is added and emptied again is taken out of the file.
+                   Columns(f, Sub(d)
+                                  d.FormatNamen.SelectedItem = "Text"
+                                  d.tb_1.Text = "a"
+                                  d.tb_1.Text = ""
+                                  d.OK_Button.PerformClick()
+                              End Sub)
+                   Assert.Equal(Color.Red.ToArgb, grid.Item(0, 0).Style.BackColor.ToArgb)
                End Sub)
     End Sub
 
@@ -142,11 +194,15 @@ Public Class FormatTest
                                   d.FormatNamen.SelectedItem = "FirstRow"
                                   UI.Answers.Enqueue(Colour(Color.Yellow))
                                   d.Bt_Background_1.PerformClick()
+                                  Assert.StartsWith("FirstRow|||" & Color.Yellow.ToArgb & "|", d.GetFormat("FirstRow"))
+                                  ' A second change to the same row is saved too.
+                                  UI.Answers.Enqueue(Colour(Color.Orange))
+                                  d.Bt_Background_1.PerformClick()
                                   d.OK_Button.PerformClick()
                               End Sub)
                    Dim grid = UI.Ctl(Of DataGridView)(f, "dataGridView_preView")
-                   Assert.Equal(Color.Yellow.ToArgb, grid.Item(1, 0).Style.BackColor.ToArgb)
-                   Assert.Equal(Color.Yellow.ToArgb, grid.Item(1, 2).Style.BackColor.ToArgb)
+                   Assert.Equal(Color.Orange.ToArgb, grid.Item(1, 0).Style.BackColor.ToArgb)
+                   Assert.Equal(Color.Orange.ToArgb, grid.Item(1, 2).Style.BackColor.ToArgb)
                End Sub)
     End Sub
 End Class

@@ -69,8 +69,8 @@ Public Class LocalLogTest
                    Preview(f, Write("unicode.csv", text, New UnicodeEncoding(False, False)))
                    Assert.Equal("café", Grid(f).Item(0, 0).Value)
                    UI.Ctl(Of RadioButton)(f, "rdbOEM").Checked = True
-                   Preview(f, Write("oem.csv", text, Encoding.GetEncoding(1252)))
-                   Assert.Equal("caf?", Grid(f).Item(0, 0).Value)
+                   Preview(f, Write("oem.csv", text, Encoding.GetEncoding(850)))
+                   Assert.Equal("café", Grid(f).Item(0, 0).Value)
                    UI.Ctl(Of RadioButton)(f, "rdbOEM").Checked = False
                    Preview(f, Write("utf8.csv", text))
                    Assert.Equal("café", Grid(f).Item(0, 0).Value)
@@ -95,7 +95,6 @@ Public Class LocalLogTest
     Public Sub MissingFileIsReportedWithoutACrash()
         UI.Run(Sub()
                    Dim f = UI.Start()
-                   UI.Answers.Enqueue(UI.Click("OK"))
                    UI.Answers.Enqueue(UI.Click("OK"))
                    Preview(f, Path.Combine(Logs, "nothere.csv"))
                    Assert.Contains("LogFile nothere.csv not found", UI.Seen(0))
@@ -153,8 +152,10 @@ Public Class LocalLogTest
                    Dim target = Write("copy.csv", "old")
                    UI.Answers.Enqueue(UI.Pick(target))
                    UI.Answers.Enqueue(UI.Click("OK"))
+                   f.issaved = False
                    f.SpeichernToolStripMenuItem.PerformClick()
                    Assert.Equal(Sample, File.ReadAllText(target))
+                   Assert.True(f.issaved)
                    UI.Answers.Enqueue(Sub(d)
                                           Assert.Equal(Logs, f.SaveFileDialog1.InitialDirectory)
                                           Assert.Equal("copy.csv", f.SaveFileDialog1.FileName)
@@ -177,8 +178,8 @@ Public Class LocalLogTest
                    UI.Answers.Enqueue(UI.Click("Cancel"))
                    UI.Answers.Enqueue(UI.Click("Cancel"))
                    f.ÖffnenToolStripButton.PerformClick()
-                   Assert.True(f.issaved)
-                   f.issaved = False
+                   ' The save was cancelled, so the log is still not saved.
+                   Assert.False(f.issaved)
                    UI.Answers.Enqueue(UI.Click("No"))
                    f.NeuToolStripMenuItem.PerformClick()
                    Assert.Equal(0, Grid(f).ColumnCount)

@@ -5,7 +5,8 @@ Public Class StartTest
     <Fact>
     Public Sub MainWindowOpensWithTheSettingsOfTheIniFile()
         UI.Run(Sub()
-                   Dim f = UI.Start("US:tester", "pw:secret")
+                   ' Arguments that name no setting are passed over.
+                   Dim f = UI.Start("US:tester", "debug", "P:x", "pw:secret")
                    Assert.Same(MyProject.Forms.Form1, f)
                    Assert.True(UI.Ctl(Of RadioButton)(f, "rdbSemicolon").Checked)
                    Assert.False(UI.Ctl(Of RadioButton)(f, "rdbTab").Checked)

@@ -5,10 +5,11 @@ Public Class cDirListTest
     Public Sub ListsItemsByNameAndPosition()
         Dim list As New cDirList
         Dim created As New Date(2026, 1, 2)
-        list.Add(&H21, created, created.AddDays(1), created.AddDays(2), 120, "a.csv")
+        Dim added As cDirItem = list.Add(&H21, created, created.AddDays(1), created.AddDays(2), 120, "a.csv")
         list.Add(&H12, created, created, created, 0, "logs")
         Assert.Equal(2, list.Count)
         Dim a As cDirItem = list.Item("a.csv")
+        Assert.Same(added, a)
         Assert.True(a.Archive And a.ReadOnly_Renamed)
         Assert.False(a.Directory Or a.Hidden)
         Assert.Equal(created.AddDays(2), a.LastWriteTime)
