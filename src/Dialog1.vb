@@ -386,7 +386,7 @@ Public Class Dialog1
         Return "-1"
 
     End Function
-    Private Sub TB_Bis_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_2.TextChanged
+    Private Sub tb_2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_2.TextChanged
 
         Try
             ' Errors while saving are dropped here, and the text stays in the box.
@@ -395,7 +395,7 @@ Public Class Dialog1
         End Try
        
     End Sub
-    Private Sub tb_von_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_1.TextChanged
+    Private Sub tb_1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_1.TextChanged
         Try
             Safefrm()
         Catch ex As Exception

@@ -74,11 +74,11 @@ Partial Public Class Form1
 
             fileCSV = My.Application.Info.DirectoryPath + "\" + ir.Eintrag("LOGFileName", 1)
             dirCSV = My.Application.Info.DirectoryPath
-            fileNevCSV = ir.Eintrag("LOGFileName", 1)
+            fileNameCSV = ir.Eintrag("LOGFileName", 1)
             ' Any earlier local copy is removed first, so an old log is never kept under the
             ' current file name.
             If My.Computer.FileSystem.FileExists(fileCSV) Then My.Computer.FileSystem.DeleteFile(fileCSV)
-            myuristring = "FTP://" & IPtext.Text.Trim & "/" & fileNevCSV.Trim
+            myuristring = "FTP://" & IPtext.Text.Trim & "/" & fileNameCSV.Trim
             ' The Uri is built here so an address that can't be parsed is reported before any FTP
             ' call.
             myuri = New System.Uri(myuristring)
@@ -234,7 +234,7 @@ Partial Public Class Form1
             txtFileToImport.Text = My.Computer.FileSystem.GetName(OpenFile)
             fileCSV = OpenFile
             dirCSV = My.Computer.FileSystem.GetFileInfo(OpenFile).DirectoryName
-            fileNevCSV = My.Computer.FileSystem.GetFileInfo(OpenFile).Name
+            fileNameCSV = My.Computer.FileSystem.GetFileInfo(OpenFile).Name
 
             Me.Cursor = Cursors.WaitCursor
             RunPreview()

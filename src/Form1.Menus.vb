@@ -22,7 +22,7 @@ Partial Public Class Form1
                 Exit Sub
             End If
             RowValue = Cell.Value.GetType().ToString()
-        Catch pyEx As Exception
+        Catch ex As Exception
             Exit Sub
 
         End Try

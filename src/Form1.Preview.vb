@@ -85,7 +85,7 @@ Partial Public Class Form1
         Try
             Dialog1.FormatNamen.Items.Clear()
 
-            StatusStrip1.Items(0).Text = "Loading " & fileNevCSV
+            StatusStrip1.Items(0).Text = "Loading " & fileNameCSV
 
             StatusStrip1.Show()
             Me.Refresh()
@@ -106,7 +106,7 @@ Partial Public Class Form1
             If dsPreview.Tables.Count > 0 Then
                 dsPreview.Tables(0).Select(Filterstr)
 
-                StatusStrip1.Items(0).Text = fileNevCSV & ": " & dsPreview.Tables(0).Rows.Count.ToString & " Rows"
+                StatusStrip1.Items(0).Text = fileNameCSV & ": " & dsPreview.Tables(0).Rows.Count.ToString & " Rows"
             End If
 
             StatusStrip1.Show()
@@ -180,7 +180,7 @@ Partial Public Class Form1
 #Region "Menu's"
 
     ''' <summary>
-    ''' Finds the section named [fileNevCSV] in schema.ini in dirCSV and sets the separator and character set
+    ''' Finds the section named [fileNameCSV] in schema.ini in dirCSV and sets the separator and character set
     ''' options from its keys.
     ''' </summary>
     Overloads Sub setINIWerte()
@@ -205,7 +205,7 @@ Partial Public Class Form1
                     If myString(lineIndex).Substring(0, 1) = "[" Then
                         start_section = False
                     End If
-                    If myString(lineIndex).ToUpper = "[" & fileNevCSV.ToUpper & "]" Then
+                    If myString(lineIndex).ToUpper = "[" & fileNameCSV.ToUpper & "]" Then
                         start_section = True
                     End If
                     If myString(lineIndex).Substring(0, 1) <> "[" Then
@@ -242,7 +242,7 @@ Partial Public Class Form1
                                     ' "Delimited(,)". A value shorter than 11 characters throws
                                     ' here.
                                     If cont.ToUpper = "CSVDELIMITED" Then cont = "Delimited(,)"
-                                    myFormatString1 = cont.Substring(myformats_ForeColor, 1)
+                                    myFormatString1 = cont.Substring("Delimited(".Length, 1)
                                     strFormat = cont
                                     Select Case myFormatString1
                                         Case ";"
@@ -425,7 +425,7 @@ Partial Public Class Form1
             Else
 
                 ' With no file, the returned DataSet has no tables.
-                MessageBox.Show("LogFile " & fileNevCSV.Trim & " not found", "Error - LoadCSV", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("LogFile " & fileNameCSV.Trim & " not found", "Error - LoadCSV", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 lf.WriteLog("Error - LoadCSV  LogFile not found ", 1)
 
             End If
@@ -448,7 +448,7 @@ Partial Public Class Form1
     ''' </summary>
     Function LoadCSVALT(ByVal numberOfRows As Integer, ByVal wstr As String) As DataSet
         Dim ds As DataSet = New DataSet()
-        Dim oledbConn As System.Data.Odbc.OdbcConnection = Nothing
+        Dim odbcConn As System.Data.Odbc.OdbcConnection = Nothing
 
         Try
 
@@ -459,19 +459,19 @@ Partial Public Class Form1
                 Dim MyconString As String = "Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=" & Me.dirCSV.Trim & ";Extensions=asc,csv,tab,txt;Persist Security Info=False"
 
 
-                oledbConn = New System.Data.Odbc.OdbcConnection(MyconString.Trim)
-                oledbConn.Open()
+                odbcConn = New System.Data.Odbc.OdbcConnection(MyconString.Trim)
+                odbcConn.Open()
 
                 ' wstr is appended as SQL text, so it must be empty or a full clause that starts
                 ' with a space.
-                Dim sql As String = "select * from [" & fileNevCSV.Trim & "]" & wstr
+                Dim sql As String = "select * from [" & fileNameCSV.Trim & "]" & wstr
 
 
                 ' Create new DataAdapter
-                Dim oleda As Odbc.OdbcDataAdapter = New Odbc.OdbcDataAdapter(sql, oledbConn)
+                Dim odbcAdapter As Odbc.OdbcDataAdapter = New Odbc.OdbcDataAdapter(sql, odbcConn)
 
                 ' fill the DataSet from your DataAdapter
-                oleda.Fill(ds, "csv")
+                odbcAdapter.Fill(ds, "csv")
 
                 If ds.Tables(0).Rows.Count > 0 Then
                     For i As Integer = 0 To ds.Tables(0).Columns.Count - 1
@@ -494,17 +494,17 @@ Partial Public Class Form1
                     Next
                 End If
 
-                oledbConn.Close()
+                odbcConn.Close()
             Else
 
-                MessageBox.Show("LogFile " & fileNevCSV.Trim & " not found", "Error - LoadCSV", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("LogFile " & fileNameCSV.Trim & " not found", "Error - LoadCSV", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 lf.WriteLog("Error - LoadCSV  LogFile not found ", 1)
 
             End If
 
 
         Catch ex As Exception
-            If oledbConn IsNot Nothing Then oledbConn.Close()
+            If odbcConn IsNot Nothing Then odbcConn.Close()
             MessageBox.Show(ex.Message, "Error - LoadCSV", MessageBoxButtons.OK, MessageBoxIcon.Error)
             lf.WriteLog("Error - LoadCSV" & ex.Message, 1)
 

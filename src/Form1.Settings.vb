@@ -293,8 +293,8 @@ Partial Public Class Form1
             Dim sw As New System.IO.StreamWriter(fs)
 
             ' The text driver matches a schema.ini section to a file in the same folder by its
-            ' bare file name. That is why fileNevCSV is used here, not the full path.
-            Dim TextToWrite30 As String = "[" & Me.fileNevCSV & "]"
+            ' bare file name. That is why fileNameCSV is used here, not the full path.
+            Dim TextToWrite30 As String = "[" & Me.fileNameCSV & "]"
             Dim TextToWrite31 As String = "ColNameHeader=" & Me.chkFirstRowColumnNames.Checked.ToString()
             Dim TextToWrite32 As String = "Format=" & Me.strFormat
             ' The text driver samples this many rows to guess column types.
@@ -324,7 +324,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Runs on every edit of the text box. dirCSV and fileNevCSV always follow it, and writeSchema
+    ''' Runs on every edit of the text box. dirCSV and fileNameCSV always follow it, and writeSchema
     ''' relies on both.
     ''' </summary>
     Private Sub txtFileToImport_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFileToImport.TextChanged
@@ -332,7 +332,7 @@ Partial Public Class Form1
         Me.fileCSV = Me.txtFileToImport.Text
         Try
             Me.dirCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).DirectoryName
-            Me.fileNevCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).Name
+            Me.fileNameCSV = My.Computer.FileSystem.GetFileInfo(Me.fileCSV).Name
         Catch ex As Exception
         End Try
 

@@ -623,7 +623,7 @@ Partial Public Class Form1
 #Region "Varialbes declaration"
     Private fileCSV As String
     Private dirCSV As String
-    Private fileNevCSV As String
+    Private fileNameCSV As String
     Private strFormat As String
     Private strEncoding As String
     Private rowCount As Long = 0
