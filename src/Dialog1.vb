@@ -27,7 +27,7 @@ Public Class Dialog1
 
         mystatus = MsgBoxResult.Cancel
         ' Puts back the file copied in Dialog1_Load.
-        If My.Computer.FileSystem.FileExists((FormatFileNAmebak)) Then
+        If My.Computer.FileSystem.FileExists(FormatFileNAmebak) Then
             My.Computer.FileSystem.CopyFile(FormatFileNAmebak, FormatFileNAme, True)
         End If
         ' Saving is off while the boxes are emptied, so their TextChanged does not write into the
@@ -67,16 +67,16 @@ Public Class Dialog1
             End If
             FormatNamen.Items.Clear()
             FormatNamen.Items.AddRange(Form1.myHeaders)
-            FormatNamen.Items.Add(("----------------"))
-            FormatNamen.Items.Add(("FirstRow"))
-            FormatNamen.Items.Add(("SecondRow"))
-            FormatNamen.Items.Add(("FilterRow"))
+            FormatNamen.Items.Add("----------------")
+            FormatNamen.Items.Add("FirstRow")
+            FormatNamen.Items.Add("SecondRow")
+            FormatNamen.Items.Add("FilterRow")
             FormatNamen.SelectedItem = mylastFormatname
         Catch ex As Exception
 
         End Try
         ff1.Set_Disable_Date(True)
-        If Not My.Computer.FileSystem.FileExists((FormatFileNAme)) Then
+        If Not My.Computer.FileSystem.FileExists(FormatFileNAme) Then
             ff1.WriteLog("# Formatfile ", 1)
         End If
 
@@ -95,11 +95,11 @@ Public Class Dialog1
         mystatus = MsgBoxResult.Abort
         Cancel_Button.Enabled = True
         ff1.Set_Disable_Date(True)
-        If Not My.Computer.FileSystem.FileExists((FormatFileNAme)) Then
+        If Not My.Computer.FileSystem.FileExists(FormatFileNAme) Then
             ff1.WriteLog("# Formatfile ", 1)
             Call Reset_Click(sender, e)
         End If
-        If My.Computer.FileSystem.FileExists((FormatFileNAme)) Then
+        If My.Computer.FileSystem.FileExists(FormatFileNAme) Then
             ' A fresh backup is taken on every load. Cancel, and closing without OK, copy it back.
             My.Computer.FileSystem.CopyFile(FormatFileNAme, FormatFileNAmebak, True)
         End If
@@ -145,7 +145,7 @@ Public Class Dialog1
         ' name_4.
         If InStr(noformat, fname, CompareMethod.Text) > 0 Then
             mystring = fname & "|"
-            mystring &= tb_1.Text.ToString.Trim & "|"
+            mystring &= tb_1.Text.Trim & "|"
             mystring &= "|"
             mystring &= tb_1.BackColor.ToArgb.ToString & "|"
             mystring &= tb_1.Font.Name & "|"
@@ -169,7 +169,7 @@ Public Class Dialog1
 
         If tb_1.Text.Trim.Length > 0 Then
             mystring = fname & "_1|"
-            mystring &= tb_1.Text.ToString.Trim & "|"
+            mystring &= tb_1.Text.Trim & "|"
             mystring &= "|"
             mystring &= tb_1.BackColor.ToArgb.ToString & "|"
             mystring &= tb_1.Font.Name & "|"
@@ -197,7 +197,7 @@ Public Class Dialog1
 
         If tb_2.Text.Trim.Length > 0 Then
             mystring = fname & "_2|"
-            mystring &= tb_2.Text.ToString.Trim & "|"
+            mystring &= tb_2.Text.Trim & "|"
             mystring &= "|"
             mystring &= tb_2.BackColor.ToArgb.ToString & "|"
             mystring &= tb_2.Font.Name & "|"
@@ -223,7 +223,7 @@ Public Class Dialog1
 
         If tb_3.Text.Trim.Length > 0 Then
             mystring = fname & "_3|"
-            mystring &= tb_3.Text.ToString.Trim & "|"
+            mystring &= tb_3.Text.Trim & "|"
             mystring &= "|"
             mystring &= tb_3.BackColor.ToArgb.ToString & "|"
             mystring &= tb_3.Font.Name & "|"
@@ -249,7 +249,7 @@ Public Class Dialog1
 
         If tb_4.Text.Trim.Length > 0 Then
             mystring = fname & "_4|"
-            mystring &= tb_4.Text.ToString.Trim & "|"
+            mystring &= tb_4.Text.Trim & "|"
             mystring &= "|"
             mystring &= tb_4.BackColor.ToArgb.ToString & "|"
             mystring &= tb_4.Font.Name & "|"
@@ -354,10 +354,10 @@ Public Class Dialog1
                 fs2 = 0
                 ' A VB True converts to -1 with all bits set, so FontStyle.Bold And -1 keeps Bold
                 ' (1) and And 0 drops it. Bold plus underline gives 1 Or 4 = 5.
-                fs2 = CInt(FontStyle.Bold And CBool((myfstring(6).ToUpper = "TRUE")))
-                fs2 = CInt(fs2) Or CInt(FontStyle.Italic And CBool((myfstring(7).ToUpper = "TRUE")))
-                fs2 = CInt(fs2) Or CInt(FontStyle.Strikeout And CBool((myfstring(8).ToUpper = "TRUE")))
-                fs2 = CInt(fs2) Or CInt(FontStyle.Underline And CBool((myfstring(9).ToUpper = "TRUE")))
+                fs2 = FontStyle.Bold And (myfstring(6).ToUpper = "TRUE")
+                fs2 = fs2 Or (FontStyle.Italic And (myfstring(7).ToUpper = "TRUE"))
+                fs2 = fs2 Or (FontStyle.Strikeout And (myfstring(8).ToUpper = "TRUE"))
+                fs2 = fs2 Or (FontStyle.Underline And (myfstring(9).ToUpper = "TRUE"))
                 ' CSng parses with the current culture, as Font.Size.ToString wrote it, so a size
                 ' written as "8,25" only reads back under a comma-decimal culture.
                 Dim fs1 As New Font(myfstring(4), CSng(myfstring(5)), fs2)
@@ -406,8 +406,8 @@ Public Class Dialog1
         Try
             ' Nothing happens when the format file is missing. Dialog1_Load writes the header line
             ' before calling here.
-            If My.Computer.FileSystem.FileExists((FormatFileNAme)) Then
-                If My.Computer.FileSystem.FileExists((FormatFileDEF)) Then
+            If My.Computer.FileSystem.FileExists(FormatFileNAme) Then
+                If My.Computer.FileSystem.FileExists(FormatFileDEF) Then
                     ' CopyFile without overwrite fails on an existing target, hence the delete
                     ' first.
                     My.Computer.FileSystem.DeleteFile(FormatFileNAme)

@@ -8,7 +8,6 @@ Partial Public Class Form1
     Public Sub f_grid()
         Dim c As Integer
         Dim r As Integer
-        Dim RowValue As String
 
         Try
             ' c and r are still 0 here, so this only checks cell (0,0). An empty grid or a null or
@@ -21,7 +20,6 @@ Partial Public Class Form1
             If Cell.Value.GetType().ToString() = "System.DBNull" Then
                 Exit Sub
             End If
-            RowValue = Cell.Value.GetType().ToString()
         Catch ex As Exception
             Exit Sub
 
@@ -134,10 +132,9 @@ Partial Public Class Form1
                 Next r
             Next c
         Catch myEx As Exception
-            Dim msg As String = myEx.Message
             ' c and r still hold the cell where formatting failed, so the message and the log
             ' entry point to it.
-            MessageBox.Show(msg, "Error Cellformating Column: (" & mytypes(c).ToString & ")  " & c.ToString & " Row: " & r.ToString)
+            MessageBox.Show(myEx.Message, "Error Cellformating Column: (" & mytypes(c).ToString & ")  " & c.ToString & " Row: " & r.ToString)
             lf.WriteLog("Error Cellformating Column: (" & mytypes(c).ToString & ")  " & c.ToString & " Row: " & r.ToString & "  " & myEx.Message, 1)
         End Try
     End Sub
@@ -261,9 +258,8 @@ Partial Public Class Form1
 
     Public Sub Create_HTML_File()
 
-        Dim fileEncoding As Encoding = enc_ISO
         ' False overwrites any earlier report at Printfile instead of appending to it.
-        Dim sw As New StreamWriter(Me.Printfile, False, fileEncoding)
+        Dim sw As New StreamWriter(Me.Printfile, False, enc_ISO)
         Dim st As String = "<html xmlns=""http://www.w3.org/1999/xhtml"">"
         sw.WriteLine(st)
         st = "<head>  <title>VALBERA ALERT Manager  " & System.Net.WebUtility.HtmlEncode(ir.Eintrag("Device", 1)) & " </title> </head>"
@@ -374,9 +370,9 @@ Partial Public Class Form1
 
                     End Try
 
-                    st += " "" align=""center"">" + RowValue.ToString() + "</td>  "
+                    st += " "" align=""center"">" + RowValue + "</td>  "
                 Else
-                    st = "<td style=""font-weight: bold;  "" align=""center"">" + RowValue.ToString() + " </td>  "
+                    st = "<td style=""font-weight: bold;  "" align=""center"">" + RowValue + " </td>  "
                 End If
                 sw.WriteLine(st)
             Next

@@ -32,7 +32,6 @@ Partial Public Class Form1
     Const FileFilterSTring As String = "CSV files (*.csv)|*.csv|All files (*.*)|*.*"
 
 #End Region
-    Private Shared enc_ASC As System.Text.Encoding = System.Text.Encoding.ASCII
     Private Shared enc_ISO As System.Text.Encoding = System.Text.Encoding.GetEncoding(1252)
     Private Shared enc_UTF8 As System.Text.Encoding = System.Text.Encoding.UTF8
     Private Shared enc_UNI As System.Text.Encoding = System.Text.Encoding.Unicode
@@ -53,7 +52,7 @@ Partial Public Class Form1
         browseFileDialog.RestoreDirectory = True ' Stellt Dir. nach Benutzung des Dialogs wieder her
 
         If browseFileDialog.ShowDialog() = DialogResult.OK Then 'Wenn Dialog OK
-            txtFileToImport.Text = browseFileDialog.FileName.ToString()
+            txtFileToImport.Text = browseFileDialog.FileName
         End If
     End Sub
 
@@ -111,38 +110,6 @@ Partial Public Class Form1
 
             StatusStrip1.Show()
 
-            Dim cmb As New ComboBox
-            cmb.DropDownStyle = ComboBoxStyle.DropDownList
-
-            Dim newDataGridViewComboBoxColumn As New DataGridViewComboBoxColumn()
-            Dim cmbcolum2 As New DataGridViewComboBoxColumn
-            Dim cmbcolum3 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum4 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum5 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum6 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum7 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum8 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum9 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum10 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum11 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum12 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum13 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum14 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum15 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum16 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum17 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum18 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum19 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum20 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum21 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum22 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum23 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum24 As New DataGridViewComboBoxColumn()
-            Dim cmbcolum25 As New DataGridViewComboBoxColumn()
-
-
-
-
             If dsPreview.Tables.Count > 0 Then
                 dataGridView_preView.DataSource = dsPreview
                 dataGridView_preView.DataMember = dsPreview.Tables(0).TableName
@@ -183,7 +150,7 @@ Partial Public Class Form1
     ''' Finds the section named [fileNameCSV] in schema.ini in dirCSV and sets the separator and character set
     ''' options from its keys.
     ''' </summary>
-    Overloads Sub setINIWerte()
+    Sub setINIWerte()
         Dim _start As Boolean = False
         Dim start_section As Boolean = False
         Dim readcontent As Boolean = False
@@ -307,14 +274,12 @@ Partial Public Class Form1
         Dim Trennzeichen As String
         Dim input As StreamReader = Nothing
         Try
-            Dim trennZ As Char
 
             ' An empty "other" separator falls back to ";".
             If rdbSemicolon.Checked = True Then
                 Trennzeichen = ";"
             ElseIf rdbTab.Checked = True Then
-                trennZ = vbTab
-                Trennzeichen = trennZ.ToString
+                Trennzeichen = vbTab
             ElseIf rdbSeparatorOther.Checked = True Then
                 Trennzeichen = txtSeparatorOtherChar.Text
             Else
@@ -325,7 +290,6 @@ Partial Public Class Form1
             End If
 
             If My.Computer.FileSystem.FileExists(fileCSV) Then ' Logfile kann geöffnet werden
-                Dim filefind As Boolean = True
                 Dim fileEncoding As System.Text.Encoding
                 ' ANSI maps to code page 1252, Unicode to UTF-16LE and OEM to code page 850. UTF-8 is
                 ' used when none is checked.

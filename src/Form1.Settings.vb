@@ -294,19 +294,12 @@ Partial Public Class Form1
 
             ' The text driver matches a schema.ini section to a file in the same folder by its
             ' bare file name. That is why fileNameCSV is used here, not the full path.
-            Dim TextToWrite30 As String = "[" & Me.fileNameCSV & "]"
-            Dim TextToWrite31 As String = "ColNameHeader=" & Me.chkFirstRowColumnNames.Checked.ToString()
-            Dim TextToWrite32 As String = "Format=" & Me.strFormat
+            sw.WriteLine("[" & Me.fileNameCSV & "]")
+            sw.WriteLine("ColNameHeader=" & Me.chkFirstRowColumnNames.Checked.ToString())
+            sw.WriteLine("Format=" & Me.strFormat)
             ' The text driver samples this many rows to guess column types.
-            Dim TextToWrite33 As String = "MaxScanRows=25"
-            Dim TextToWrite34 As String = "CharacterSet=" & Me.strEncoding
-
-
-            sw.WriteLine(TextToWrite30.ToString())
-            sw.WriteLine(TextToWrite31.ToString())
-            sw.WriteLine(TextToWrite32.ToString())
-            sw.WriteLine(TextToWrite33.ToString())
-            sw.WriteLine(TextToWrite34.ToString())
+            sw.WriteLine("MaxScanRows=25")
+            sw.WriteLine("CharacterSet=" & Me.strEncoding)
             sw.WriteLine("DecimalSymbol=" & ir.Eintrag("CSV_DecimalSymbol", 1))
             sw.WriteLine("DateTimeFormat=" & ir.Eintrag("CSV_DateTimeFormat", 1))
             sw.WriteLine("NumberDigits=" & ir.Eintrag("CSV_NumberDigits", 1))
@@ -394,11 +387,6 @@ Partial Public Class Form1
         ''     Die Einstellungen vom LogFileReader
         ''------------------------------------------------------------------------------------------------------------
         Try
-        Catch ex As Exception
-        End Try
-
-
-        Try
             ' Menue(True/False) -----------------------------------------------------
             Me.MenuStrip1.Visible = IIf(ir.Eintrag("Menue_Visible", 1).ToString().ToUpper = "TRUE", True, False)
 
@@ -423,8 +411,6 @@ Partial Public Class Form1
             rdbAnsi.Checked = IIf(ir.Eintrag("CSV_CharacterSet", 1) = "ANSI", True, False)
             rdbUnicode.Checked = IIf(ir.Eintrag("CSV_CharacterSet", 1) = "UNICODE", True, False)
             rdbOEM.Checked = IIf(ir.Eintrag("CSV_CharacterSet", 1) = "OEM", True, False)
-
-            chkFirstRowColumnNames.Checked = IIf(ir.Eintrag("CSV_FirstRowColumnNames", 1) = "TRUE", True, False)
 
             txtFileToImport.Text = ir.Eintrag("LOGFileName", 1)
 
