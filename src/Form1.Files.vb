@@ -192,8 +192,8 @@ Partial Public Class Form1
             SaveFileDialog1.FileName = savefilename
             myReturn = SaveFileDialog1.ShowDialog
 
-            ' 1 is DialogResult.OK; Cancel skips the copy.
-            If myReturn = 1 Then
+            ' Cancel skips the copy.
+            If myReturn = DialogResult.OK Then
                 SaveFile = SaveFileDialog1.FileName
                 Microsoft.Win32.Registry.SetValue(TULF_REGHIVE, "SaveDirectory", My.Computer.FileSystem.GetParentPath(SaveFileDialog1.FileName))
                 Microsoft.Win32.Registry.SetValue(TULF_REGHIVE, "SaveFile", My.Computer.FileSystem.GetName(SaveFileDialog1.FileName))
@@ -259,8 +259,7 @@ Partial Public Class Form1
             OpenFileDialog1.FileName = openfilename
             OpenFileDialog1.InitialDirectory = opendirectory
             myReturn = OpenFileDialog1.ShowDialog
-            ' 1 is DialogResult.OK.
-            If myReturn = 1 Then
+            If myReturn = DialogResult.OK Then
                 OpenFile = OpenFileDialog1.FileName
                 Microsoft.Win32.Registry.SetValue(TULF_REGHIVE, "OpenDirectory", My.Computer.FileSystem.GetParentPath(OpenFileDialog1.FileName))
                 Microsoft.Win32.Registry.SetValue(TULF_REGHIVE, "OpenFile", My.Computer.FileSystem.GetName(OpenFileDialog1.FileName))

@@ -56,9 +56,9 @@ Partial Public Class Form1
                     ' nothing.
                     If myformats(0, 1, c) = "TRUE" Then
                         found = False
-                        If myformats(1, 1, c).Length > 0 Then
+                        If myformats(myformats_Von, 1, c).Length > 0 Then
                             found = True
-                            above = myformats(1, 1, c)
+                            above = myformats(myformats_Von, 1, c)
                         End If
                         act_Rowvalue = dataGridView_preView.Item(c, r).Value.ToString()
                         value_found = False
@@ -70,16 +70,16 @@ Partial Public Class Form1
                         End If
                         If value_found = True Then
                             dataGridView_preView.Item(c, r).Style.BackColor = myBackcolors(c)
-                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(3, 1, c))
+                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(myformats_Bcolor, 1, c))
                             dataGridView_preView.Item(c, r).Style.Font = myfonts(1, c)
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 1, c))
                         End If
                     End If
                     If myformats(0, 2, c) = "TRUE" Then
                         found = False
-                        If myformats(1, 2, c).Length > 0 Then
+                        If myformats(myformats_Von, 2, c).Length > 0 Then
                             found = True
-                            above = myformats(1, 2, c)
+                            above = myformats(myformats_Von, 2, c)
                         End If
                         act_Rowvalue = dataGridView_preView.Item(c, r).Value.ToString()
                         value_found = False
@@ -88,16 +88,16 @@ Partial Public Class Form1
                         End If
                         If value_found = True Then
                             dataGridView_preView.Item(c, r).Style.BackColor = myBackcolors(c)
-                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(3, 2, c))
+                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(myformats_Bcolor, 2, c))
                             dataGridView_preView.Item(c, r).Style.Font = myfonts(2, c)
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 2, c))
                         End If
                     End If
                     If myformats(0, 3, c) = "TRUE" Then
                         found = False
-                        If myformats(1, 3, c).Length > 0 Then
+                        If myformats(myformats_Von, 3, c).Length > 0 Then
                             found = True
-                            above = myformats(1, 3, c)
+                            above = myformats(myformats_Von, 3, c)
                         End If
                         act_Rowvalue = dataGridView_preView.Item(c, r).Value.ToString()
                         value_found = False
@@ -106,16 +106,16 @@ Partial Public Class Form1
                         End If
                         If value_found = True Then
                             dataGridView_preView.Item(c, r).Style.BackColor = myBackcolors(c)
-                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(3, 3, c))
+                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(myformats_Bcolor, 3, c))
                             dataGridView_preView.Item(c, r).Style.Font = myfonts(3, c)
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 3, c))
                         End If
                     End If
                     If myformats(0, 4, c) = "TRUE" Then
                         found = False
-                        If myformats(1, 4, c).Length > 0 Then
+                        If myformats(myformats_Von, 4, c).Length > 0 Then
                             found = True
-                            above = myformats(1, 4, c)
+                            above = myformats(myformats_Von, 4, c)
                         End If
                         act_Rowvalue = dataGridView_preView.Item(c, r).Value.ToString()
                         value_found = False
@@ -124,7 +124,7 @@ Partial Public Class Form1
                         End If
                         If value_found = True Then
                             dataGridView_preView.Item(c, r).Style.BackColor = myBackcolors(c)
-                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(3, 4, c))
+                            dataGridView_preView.Item(c, r).Style.BackColor = Drawing.Color.FromArgb(myformats(myformats_Bcolor, 4, c))
                             dataGridView_preView.Item(c, r).Style.Font = myfonts(4, c)
                             dataGridView_preView.Item(c, r).Style.ForeColor = Drawing.Color.FromArgb(myformats(myformats_ForeColor, 4, c))
                         End If

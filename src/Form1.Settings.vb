@@ -39,47 +39,47 @@ Partial Public Class Form1
             nr = Dialog1.NrFormat(key)
             inhalt = Dialog1.ff1.Get_Line(nr + 1)
             f = Split(inhalt, "|")
-            myformats(1, 1, i) = "Von"
-            myformats(2, 1, i) = "BIS"
-            myformats(3, 1, i) = "Bcolor"
-            myformats(4, 1, i) = "Font"
-            myformats(5, 1, i) = "Size"
-            myformats(6, 1, i) = "Bold"
-            myformats(7, 1, i) = "Italic"
-            myformats(8, 1, i) = "Strikeout"
-            myformats(9, 1, i) = "Underline"
+            myformats(Me.myformats_Von, 1, i) = "Von"
+            myformats(Me.myformats_BIS, 1, i) = "BIS"
+            myformats(Me.myformats_Bcolor, 1, i) = "Bcolor"
+            myformats(Me.myformats_Font, 1, i) = "Font"
+            myformats(Me.myformats_Size, 1, i) = "Size"
+            myformats(Me.myformats_Bold, 1, i) = "Bold"
+            myformats(Me.myformats_Italic, 1, i) = "Italic"
+            myformats(Me.myformats_Strikeout, 1, i) = "Strikeout"
+            myformats(Me.myformats_Underline, 1, i) = "Underline"
             myformats(Me.myformats_ForeColor, 1, i) = "ForeColor"
 
 
             ' These overwrite the label strings set just above. Field 0 is the rule name and is
             ' not copied.
-            myformats(1, 1, i) = f(1)
-            myformats(2, 1, i) = f(2)
-            myformats(3, 1, i) = f(3)
-            myformats(4, 1, i) = f(4)
-            myformats(5, 1, i) = f(5)
-            myformats(6, 1, i) = f(6)
-            myformats(7, 1, i) = f(7)
-            myformats(8, 1, i) = f(8)
-            myformats(9, 1, i) = f(9)
+            myformats(Me.myformats_Von, 1, i) = f(Me.myformats_Von)
+            myformats(Me.myformats_BIS, 1, i) = f(Me.myformats_BIS)
+            myformats(Me.myformats_Bcolor, 1, i) = f(Me.myformats_Bcolor)
+            myformats(Me.myformats_Font, 1, i) = f(Me.myformats_Font)
+            myformats(Me.myformats_Size, 1, i) = f(Me.myformats_Size)
+            myformats(Me.myformats_Bold, 1, i) = f(Me.myformats_Bold)
+            myformats(Me.myformats_Italic, 1, i) = f(Me.myformats_Italic)
+            myformats(Me.myformats_Strikeout, 1, i) = f(Me.myformats_Strikeout)
+            myformats(Me.myformats_Underline, 1, i) = f(Me.myformats_Underline)
             myformats(Me.myformats_ForeColor, 1, i) = f(Me.myformats_ForeColor)
 
             ' FromArgb takes a packed ARGB integer. For example, -1 is opaque white and -16777216
             ' (&HFF000000) is opaque black. myBackcolors(i) is rewritten by every rule that
             ' exists, so the highest-numbered rule sets the final colour.
-            myBackcolors(i) = System.Drawing.Color.FromArgb(CInt(myformats(3, 1, i)))
+            myBackcolors(i) = System.Drawing.Color.FromArgb(CInt(myformats(Me.myformats_Bcolor, 1, i)))
 
             Dim fontStyle As Drawing.FontStyle = Nothing
             ' In VB, CInt(True) is -1, so "And -1" keeps the style bit and "And 0" drops it. For
             ' example, Bold (1) And CInt(True) = 1.
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(6, 1, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(7, 1, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(8, 1, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(9, 1, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(Me.myformats_Bold, 1, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(Me.myformats_Italic, 1, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(Me.myformats_Strikeout, 1, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(Me.myformats_Underline, 1, i).ToUpper() = "TRUE")))
 
             ' The size string is converted with the current culture, which Form1_Load sets to
             ' en-GB.
-            Dim newFont1 As New Drawing.Font(myformats(4, 1, i), CType(myformats(5, 1, i), Single), fontStyle)
+            Dim newFont1 As New Drawing.Font(myformats(Me.myformats_Font, 1, i), CType(myformats(Me.myformats_Size, 1, i), Single), fontStyle)
             myfonts(1, i) = newFont1
         Else
             myformats(0, 1, i) = "FALSE"
@@ -92,36 +92,36 @@ Partial Public Class Form1
             nr = Dialog1.NrFormat(key)
             inhalt = Dialog1.ff1.Get_Line(nr + 1)
             f = Split(inhalt, "|")
-            myformats(1, 2, i) = "Von"
-            myformats(2, 2, i) = "BIS"
-            myformats(3, 2, i) = "Bcolor"
-            myformats(4, 2, i) = "Font"
-            myformats(5, 2, i) = "Size"
-            myformats(6, 2, i) = "Bold"
-            myformats(7, 2, i) = "Italic"
-            myformats(8, 2, i) = "Strikeout"
-            myformats(9, 2, i) = "Underline"
+            myformats(Me.myformats_Von, 2, i) = "Von"
+            myformats(Me.myformats_BIS, 2, i) = "BIS"
+            myformats(Me.myformats_Bcolor, 2, i) = "Bcolor"
+            myformats(Me.myformats_Font, 2, i) = "Font"
+            myformats(Me.myformats_Size, 2, i) = "Size"
+            myformats(Me.myformats_Bold, 2, i) = "Bold"
+            myformats(Me.myformats_Italic, 2, i) = "Italic"
+            myformats(Me.myformats_Strikeout, 2, i) = "Strikeout"
+            myformats(Me.myformats_Underline, 2, i) = "Underline"
             myformats(Me.myformats_ForeColor, 2, i) = "ForeColor"
 
-            myformats(1, 2, i) = f(1)
-            myformats(2, 2, i) = f(2)
-            myformats(3, 2, i) = f(3)
-            myformats(4, 2, i) = f(4)
-            myformats(5, 2, i) = f(5)
-            myformats(6, 2, i) = f(6)
-            myformats(7, 2, i) = f(7)
-            myformats(8, 2, i) = f(8)
-            myformats(9, 2, i) = f(9)
+            myformats(Me.myformats_Von, 2, i) = f(Me.myformats_Von)
+            myformats(Me.myformats_BIS, 2, i) = f(Me.myformats_BIS)
+            myformats(Me.myformats_Bcolor, 2, i) = f(Me.myformats_Bcolor)
+            myformats(Me.myformats_Font, 2, i) = f(Me.myformats_Font)
+            myformats(Me.myformats_Size, 2, i) = f(Me.myformats_Size)
+            myformats(Me.myformats_Bold, 2, i) = f(Me.myformats_Bold)
+            myformats(Me.myformats_Italic, 2, i) = f(Me.myformats_Italic)
+            myformats(Me.myformats_Strikeout, 2, i) = f(Me.myformats_Strikeout)
+            myformats(Me.myformats_Underline, 2, i) = f(Me.myformats_Underline)
             myformats(Me.myformats_ForeColor, 2, i) = f(Me.myformats_ForeColor)
-            myBackcolors(i) = Drawing.Color.FromArgb(CInt(myformats(3, 2, i)))
+            myBackcolors(i) = Drawing.Color.FromArgb(CInt(myformats(Me.myformats_Bcolor, 2, i)))
 
             Dim fontStyle As Drawing.FontStyle = Nothing
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(6, 2, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(7, 2, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(8, 2, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(9, 2, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(Me.myformats_Bold, 2, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(Me.myformats_Italic, 2, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(Me.myformats_Strikeout, 2, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(Me.myformats_Underline, 2, i).ToUpper() = "TRUE")))
 
-            Dim newFont2 As New Drawing.Font(myformats(4, 2, i), CType(myformats(5, 2, i), Single), fontStyle)
+            Dim newFont2 As New Drawing.Font(myformats(Me.myformats_Font, 2, i), CType(myformats(Me.myformats_Size, 2, i), Single), fontStyle)
             myfonts(2, i) = newFont2
         Else
             myformats(0, 2, i) = "FALSE"
@@ -134,36 +134,36 @@ Partial Public Class Form1
             nr = Dialog1.NrFormat(key)
             inhalt = Dialog1.ff1.Get_Line(nr + 1)
             f = Split(inhalt, "|")
-            myformats(1, 3, i) = "Von"
-            myformats(2, 3, i) = "BIS"
-            myformats(3, 3, i) = "Bcolor"
-            myformats(4, 3, i) = "Font"
-            myformats(5, 3, i) = "Size"
-            myformats(6, 3, i) = "Bold"
-            myformats(7, 3, i) = "Italic"
-            myformats(8, 3, i) = "Strikeout"
-            myformats(9, 3, i) = "Underline"
+            myformats(Me.myformats_Von, 3, i) = "Von"
+            myformats(Me.myformats_BIS, 3, i) = "BIS"
+            myformats(Me.myformats_Bcolor, 3, i) = "Bcolor"
+            myformats(Me.myformats_Font, 3, i) = "Font"
+            myformats(Me.myformats_Size, 3, i) = "Size"
+            myformats(Me.myformats_Bold, 3, i) = "Bold"
+            myformats(Me.myformats_Italic, 3, i) = "Italic"
+            myformats(Me.myformats_Strikeout, 3, i) = "Strikeout"
+            myformats(Me.myformats_Underline, 3, i) = "Underline"
             myformats(Me.myformats_ForeColor, 3, i) = "ForeColor"
 
-            myformats(1, 3, i) = f(1)
-            myformats(2, 3, i) = f(2)
-            myformats(3, 3, i) = f(3)
-            myformats(4, 3, i) = f(4)
-            myformats(5, 3, i) = f(5)
-            myformats(6, 3, i) = f(6)
-            myformats(7, 3, i) = f(7)
-            myformats(8, 3, i) = f(8)
-            myformats(9, 3, i) = f(9)
+            myformats(Me.myformats_Von, 3, i) = f(Me.myformats_Von)
+            myformats(Me.myformats_BIS, 3, i) = f(Me.myformats_BIS)
+            myformats(Me.myformats_Bcolor, 3, i) = f(Me.myformats_Bcolor)
+            myformats(Me.myformats_Font, 3, i) = f(Me.myformats_Font)
+            myformats(Me.myformats_Size, 3, i) = f(Me.myformats_Size)
+            myformats(Me.myformats_Bold, 3, i) = f(Me.myformats_Bold)
+            myformats(Me.myformats_Italic, 3, i) = f(Me.myformats_Italic)
+            myformats(Me.myformats_Strikeout, 3, i) = f(Me.myformats_Strikeout)
+            myformats(Me.myformats_Underline, 3, i) = f(Me.myformats_Underline)
             myformats(Me.myformats_ForeColor, 3, i) = f(Me.myformats_ForeColor)
-            myBackcolors(i) = Drawing.Color.FromArgb(CInt(myformats(3, 3, i)))
+            myBackcolors(i) = Drawing.Color.FromArgb(CInt(myformats(Me.myformats_Bcolor, 3, i)))
 
             Dim fontStyle As Drawing.FontStyle = Nothing
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(6, 3, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(7, 3, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(8, 3, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(9, 3, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(Me.myformats_Bold, 3, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(Me.myformats_Italic, 3, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(Me.myformats_Strikeout, 3, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(Me.myformats_Underline, 3, i).ToUpper() = "TRUE")))
 
-            Dim newFont3 As New Drawing.Font(myformats(4, 3, i), CType(myformats(5, 3, i), Single), fontStyle)
+            Dim newFont3 As New Drawing.Font(myformats(Me.myformats_Font, 3, i), CType(myformats(Me.myformats_Size, 3, i), Single), fontStyle)
             myfonts(3, i) = newFont3
         Else
             myformats(0, 3, i) = "FALSE"
@@ -176,37 +176,37 @@ Partial Public Class Form1
             nr = Dialog1.NrFormat(key)
             inhalt = Dialog1.ff1.Get_Line(nr + 1)
             f = Split(inhalt, "|")
-            myformats(1, 4, i) = "Von"
-            myformats(2, 4, i) = "BIS"
-            myformats(3, 4, i) = "Bcolor"
-            myformats(4, 4, i) = "Font"
-            myformats(5, 4, i) = "Size"
-            myformats(6, 4, i) = "Bold"
-            myformats(7, 4, i) = "Italic"
-            myformats(8, 4, i) = "Strikeout"
-            myformats(9, 4, i) = "Underline"
+            myformats(Me.myformats_Von, 4, i) = "Von"
+            myformats(Me.myformats_BIS, 4, i) = "BIS"
+            myformats(Me.myformats_Bcolor, 4, i) = "Bcolor"
+            myformats(Me.myformats_Font, 4, i) = "Font"
+            myformats(Me.myformats_Size, 4, i) = "Size"
+            myformats(Me.myformats_Bold, 4, i) = "Bold"
+            myformats(Me.myformats_Italic, 4, i) = "Italic"
+            myformats(Me.myformats_Strikeout, 4, i) = "Strikeout"
+            myformats(Me.myformats_Underline, 4, i) = "Underline"
             myformats(Me.myformats_ForeColor, 4, i) = "ForeColor"
 
-            myformats(1, 4, i) = f(1)
-            myformats(2, 4, i) = f(2)
-            myformats(3, 4, i) = f(3)
-            myformats(4, 4, i) = f(4)
-            myformats(5, 4, i) = f(5)
-            myformats(6, 4, i) = f(6)
-            myformats(7, 4, i) = f(7)
-            myformats(8, 4, i) = f(8)
-            myformats(9, 4, i) = f(9)
+            myformats(Me.myformats_Von, 4, i) = f(Me.myformats_Von)
+            myformats(Me.myformats_BIS, 4, i) = f(Me.myformats_BIS)
+            myformats(Me.myformats_Bcolor, 4, i) = f(Me.myformats_Bcolor)
+            myformats(Me.myformats_Font, 4, i) = f(Me.myformats_Font)
+            myformats(Me.myformats_Size, 4, i) = f(Me.myformats_Size)
+            myformats(Me.myformats_Bold, 4, i) = f(Me.myformats_Bold)
+            myformats(Me.myformats_Italic, 4, i) = f(Me.myformats_Italic)
+            myformats(Me.myformats_Strikeout, 4, i) = f(Me.myformats_Strikeout)
+            myformats(Me.myformats_Underline, 4, i) = f(Me.myformats_Underline)
             myformats(Me.myformats_ForeColor, 4, i) = f(Me.myformats_ForeColor)
 
-            myBackcolors(i) = Drawing.Color.FromArgb(CInt(myformats(3, 4, i)))
+            myBackcolors(i) = Drawing.Color.FromArgb(CInt(myformats(Me.myformats_Bcolor, 4, i)))
 
             Dim fontStyle As Drawing.FontStyle = Nothing
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(6, 4, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(7, 4, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(8, 4, i).ToUpper() = "TRUE")))
-            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(9, 4, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Bold And CInt(myformats(Me.myformats_Bold, 4, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Italic And CInt(myformats(Me.myformats_Italic, 4, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Strikeout And CInt(myformats(Me.myformats_Strikeout, 4, i).ToUpper() = "TRUE")))
+            fontStyle = (fontStyle Or (System.Drawing.FontStyle.Underline And CInt(myformats(Me.myformats_Underline, 4, i).ToUpper() = "TRUE")))
 
-            Dim newFont4 As New Drawing.Font(myformats(4, 4, i), CType(myformats(5, 4, i), Single), fontStyle)
+            Dim newFont4 As New Drawing.Font(myformats(Me.myformats_Font, 4, i), CType(myformats(Me.myformats_Size, 4, i), Single), fontStyle)
             myfonts(4, i) = newFont4
         Else
             myformats(0, 4, i) = "FALSE"
